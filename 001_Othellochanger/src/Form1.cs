@@ -1911,9 +1911,9 @@ namespace Othello_changer
 						this.j = 1 + 2 * (this.i - 1);
 						this.chr[this.i] = Strings.Mid(this.input_text, this.j, 2);
 					}
-					// three() reads results_t, which holds the previous result here. When
-					// results_t is empty, the chr just loaded is used. A leftover result from an
-					// earlier click takes precedence over the new input.
+					// three() reads results_t, so it is emptied first and three() works on the chr
+					// just loaded, not on a result left by an earlier click.
+					this.results_t = "";
 					this.three();
 				}
 				this.txtOutput.Text = this.results_t;

@@ -2023,7 +2023,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Starts an empty board for input and parses the text in txt_kifu2 as the moves that forward
-    ''' and back step through.
+    ''' and back step through, from move 0.
     ''' </summary>
     Sub game_in()
         Grid.Initialize_4()
@@ -2048,6 +2048,7 @@ Public Class Form1
         Next
         analyze()
         Turn = CellStatus.Black
+        Number = 0
     End Sub
 
     Private Sub forward_exe_Click(sender As System.Object, e As System.EventArgs) Handles forward_exe.Click
