@@ -92,48 +92,43 @@ Public Class Form1Tests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub ReplayStopsAtTheCommentAndTurnsAWhiteEntry()
-        WriteData(1, "1,a1,Game,2,f5d6c3d3c4,f5d6c3d3c4,2,here,E")
-        Using form = Open()
-            form.testButtons1(1).PerformClick()
-            Assert.Equal({"2", "here"}, {form.lbl_nm.Text, form.txt_kifu.Text})
-            Using board As New Bitmap(form.PictureBox1.Width, form.PictureBox1.Height)
-                form.PictureBox1.DrawToBitmap(board, New Rectangle(Point.Empty, board.Size))
-                ' f5, black, stands on screen square (2, 3) once the board is turned.
-                Assert.Equal(Color.Black.ToArgb(), board.GetPixel(Cell.Str_width + 48 * 2 + 24, Cell.Str_width + 48 * 3 + 10).ToArgb())
-            End Using
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub GameInAfterATurnedReplayStepsOnTheTurnedBoard()
-        WriteData(1, "1,a1,Game,2,f5d6c3d3c4,f5d6c3d3c4,2,here,E")
-        Using form = Open()
-            form.testButtons1(1).PerformClick()
-            form.txt_kifu2.Text = "f5d6c3"
-            form.file_exe3.PerformClick()
-            Forward(form, 3)
-            Using board As New Bitmap(form.PictureBox1.Width, form.PictureBox1.Height)
-                form.PictureBox1.DrawToBitmap(board, New Rectangle(Point.Empty, board.Size))
-                ' c3, black and crossed in white, stands on screen square (5, 5) once turned.
-                Assert.Equal(Color.Black.ToArgb(), board.GetPixel(Cell.Str_width + 48 * 5 + 24, Cell.Str_width + 48 * 5 + 10).ToArgb())
-                Dim centre = Cell.Str_width + 48 * 5 + 24
-                Assert.Contains(Color.White.ToArgb(), From dx In {-1, 0, 1} From dy In {-1, 0, 1} Select board.GetPixel(centre + dx, centre + dy).ToArgb())
-            End Using
-        End Using
-    End Sub
-
-    Private Shared Function Quiz() As Form1
-        WriteData(1, "1,a1,Game,1,f5d6c3d3c4,f5d6c3d3c4,2,here,E")
+    ''' <summary>
+    ''' Replays a1, a record stored with its comment at move 2 for player 1 (black) or 2 (white).
+    ''' </summary>
+    Private Shared Function Replay(ByVal player As Integer) As Form1
+        WriteData(1, "1,a1,Game," & player & ",f5d6c3d3c4,f5d6c3d3c4,2,here,E")
         Dim form = Open()
         form.testButtons1(1).PerformClick()
         Return form
     End Function
 
     <Fact>
+    Public Sub ReplayStopsAtTheCommentAndTurnsAWhiteEntry()
+        Using form = Replay(2), board = Ui.Board(form)
+            Assert.Equal({"2", "here"}, {form.lbl_nm.Text, form.txt_kifu.Text})
+            ' f5, black, stands on screen square (2, 3) once the board is turned.
+            Assert.Equal(Color.Black.ToArgb(), board.GetPixel(Cell.Str_width + 48 * 2 + 24, Cell.Str_width + 48 * 3 + 10).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GameInAfterATurnedReplayStepsOnTheTurnedBoard()
+        Using form = Replay(2)
+            form.txt_kifu2.Text = "f5d6c3"
+            form.file_exe3.PerformClick()
+            Forward(form, 3)
+            Using board = Ui.Board(form)
+                ' c3, black and crossed in white, stands on screen square (5, 5) once turned.
+                Dim centre = Cell.Str_width + 48 * 5 + 24
+                Assert.Equal(Color.Black.ToArgb(), board.GetPixel(centre, centre - 14).ToArgb())
+                Assert.Contains(Color.White.ToArgb(), From dx In {-1, 0, 1} From dy In {-1, 0, 1} Select board.GetPixel(centre + dx, centre + dy).ToArgb())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub QuizPlaysARightGuessAndTheReply()
-        Using form = Quiz()
+        Using form = Replay(1)
             Assert.Empty(Boxes(Sub() ClickSquare(form, 2, 2)))
             Assert.Equal("4", form.lbl_nm.Text)
             Assert.Contains("終了です", Boxes(Sub() ClickSquare(form, 2, 3)))
@@ -142,7 +137,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub QuizCountsAWrongGuess()
-        Using form = Quiz()
+        Using form = Replay(1)
             Assert.Equal({"!"}, Boxes(Sub() ClickSquare(form, 0, 7)))
             Assert.Equal("4", form.lbl_nm.Text)
             Assert.Equal({"終了です", "1回間違えました"}, Boxes(Sub() ClickSquare(form, 2, 3)))

@@ -78,6 +78,15 @@ Friend Module Ui
     End Sub
 
     ''' <summary>
+    ''' The board as PictureBox1 paints it.
+    ''' </summary>
+    Function Board(ByVal form As Form1) As Bitmap
+        Dim picture As New Bitmap(form.PictureBox1.Width, form.PictureBox1.Height)
+        form.PictureBox1.DrawToBitmap(picture, New Rectangle(Point.Empty, picture.Size))
+        Return picture
+    End Function
+
+    ''' <summary>
     ''' A right-button drag from source, released over target.
     ''' </summary>
     Sub Drag(ByVal source As Control, ByVal target As Control)
