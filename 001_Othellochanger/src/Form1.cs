@@ -755,9 +755,11 @@ namespace Othello_changer
         private void Button1_Click(object sender, EventArgs e)
 		{
 			// results_t is cleared so that the first one() or two() works on chr rather than on an
-			// earlier result.
+			// earlier result, and chr so that a shorter record picks up no moves left from a longer
+			// one.
 			this.txtOutput.Text = "";
 			this.results_t = "";
+			Array.Clear(this.chr, 0, this.chr.Length);
 			this.input_text = this.txtInput.Text;
 			int length = Strings.Len(this.input_text);
 			checked
@@ -817,8 +819,7 @@ namespace Othello_changer
 					this.chr[i] = "";
 					this.chr_c[i] = "";
 				}
-				// Start_3 does not reset the board or out_s, so this is the only place a second
-				// replay starts clean.
+				// Start_3 resets the board and out_s too, so a replay starts clean either way.
 				this.Grid.Initialize();
 				this.Number = 0;
 				this.out_s = "";
@@ -831,8 +832,9 @@ namespace Othello_changer
 			this.input_text = this.input_text.Trim();
 			char first = Conversions.ToChar(Strings.Mid(this.input_text, 1, 1));
 			// results_t must be empty before one() or two() runs so that they read the chr loaded
-			// below.
+			// below, and chr empty so that no moves of a longer record are left after it.
 			this.results_t = "";
+			Array.Clear(this.chr, 0, this.chr.Length);
 			// Only input that starts with a lowercase letter and begins with f5 is converted.
 			// Other input leaves the output as it was.
 			if (!char.IsLower(first))
@@ -1190,9 +1192,9 @@ namespace Othello_changer
 				this.analyze();
 				this.Number = 0;
 				this.Turn = CellStatus.Black;
-				// Grid and out_s are not reset here. Only Clear and form load reset the board, so
-				// a second run without Clear plays onto the previous position and appends to the
-				// previous text.
+				// Each replay starts from the opening position with an empty output.
+				this.Grid.Initialize();
+				this.out_s = "";
 				for (int j = 1; j <= this.Max; j++)
 				{
 					this.Number++;
@@ -1805,7 +1807,7 @@ namespace Othello_changer
 					// Removes the leading space that Str puts before positive numbers.
 					this.YStr[i] = Strings.Mid(Conversion.Str(i), 2);
 				}
-				// The board is set up for the first replay. After that, only Clear resets it.
+				// The board is set up at load; Clear and each replay reset it again.
 				this.Grid.Initialize();
 			}
 		}
@@ -1903,6 +1905,8 @@ namespace Othello_changer
 			if (Operators.CompareString(Strings.Mid(this.input_text, 3, 2), "f6", false) == 0)
 			{
 				int length = Strings.Len(this.input_text);
+				// chr is emptied so that no moves of a longer record are left after the new one.
+				Array.Clear(this.chr, 0, this.chr.Length);
 				checked
 				{
 					int pairCount = (int)Math.Round(unchecked((double)length / 2.0));

@@ -59,6 +59,8 @@ namespace Othellochanger.Tests
 		{
 			using (Form1 form = Open())
 			{
+				// A longer record first, so that none of its moves may be left in the result.
+				Run(form, "e6f4c3c4d3", form.Button1);
 				Assert.Equal(expected, Run(form, input, form.Button1));
 			}
 		}
@@ -91,6 +93,7 @@ namespace Othellochanger.Tests
 			using (Form1 form = Open())
 			{
 				Assert.Equal("F5 F6 D3 G5 H5 H4 F7 H6 PA ", Run(form, "f5f6d3g5h5h4f7h6", form.Button3));
+				Assert.Equal("F5 D6 ", Run(form, "f5d6", form.Button3));
 			}
 		}
 
@@ -113,6 +116,7 @@ namespace Othellochanger.Tests
 			using (Form1 form = Open())
 			{
 				((RadioButton)form.Controls["RadioB_" + move]).Checked = true;
+				Run(form, "f5d6c3d3c4", form.Button4);
 				Assert.Equal(expected, Run(form, "f5d6", form.Button4));
 			}
 		}
@@ -138,6 +142,7 @@ namespace Othellochanger.Tests
 				Run(form, "e6f4", form.Button1);
 				Assert.Equal("f5f6e6d6", Run(form, "f5f6e6f4", form.Button5));
 				Assert.Equal("f5f6e6d6", Run(form, "f5d6c3", form.Button5));
+				Assert.Equal("f5f6", Run(form, "f5f6", form.Button5));
 			}
 		}
 

@@ -1089,7 +1089,7 @@ Public Class Form1
     ''' writes. The layout, in output_data's order, is: two header lines, 24 label rows (column 1-8,
     ''' group 1-3), one settings row, one header line, then 192 entry rows column by column. The
     ''' arrays are not cleared first, so an empty field leaves the previous value in place. A
-    ''' missing file makes the StreamReader constructor throw. A shorter file makes ReadLine return
+    ''' missing file is first written empty by output_data. A shorter file makes ReadLine return
     ''' Nothing, and the Split on it then throws.
     ''' </summary>
     Sub input_data()
@@ -1102,6 +1102,7 @@ Public Class Form1
         Dim Unicode As Encoding = Encoding.GetEncoding("Shift-JIS")
 
         reversi_file = Application.StartupPath & "\" & "reversi_data.csv"
+        If Not System.IO.File.Exists(reversi_file) Then output_data()
 
         '-----------------------
         Dim sr As New System.IO.StreamReader(reversi_file, System.Text.Encoding.GetEncoding("Shift-JIS"))
@@ -1599,9 +1600,9 @@ Public Class Form1
         End If
     End Sub
     ''' <summary>
-    ''' Outside input_mode 5, a run with no wrong guesses only shows the end message and returns,
-    ''' leaving end_status unchanged. With wrong guesses the count is shown. For input_mode 0 or
-    ''' below the session is then reset, saved, reloaded and the board disabled.
+    ''' Outside input_mode 5, a run with no wrong guesses only shows the end message, sets
+    ''' end_status and returns. With wrong guesses the count is shown. For input_mode 0 or below
+    ''' the session is then reset, saved, reloaded and the board disabled.
     ''' </summary>
     Sub end_exe()
         If input_mode = 5 Then
@@ -1610,7 +1611,7 @@ Public Class Form1
                 MsgBox(error_num & "回間違えました")
             Else
                 MsgBox("終了です")
-
+                end_status = True
 
                 Exit Sub
             End If
@@ -1647,10 +1648,10 @@ Public Class Form1
             Else
                 end_status = False
                 P = PictureBox1.PointToClient(Cursor.Position)
-                ' Number is advanced before the Put, whether or not the move is legal.
-                Number = Number + 1
                 CellFromPoint(P.X, P.Y, upside)
                 If Grid.Put(Turn, X_Now, Y_Now, upside) = True Then
+                    ' Number counts only legal moves, and is advanced before ChangeTurn reads it.
+                    Number = Number + 1
                     Cell = Grid.CellFromPoint(P.X, P.Y, upside)
                     Cell.Status = Turn
                     ChangeTurn()
@@ -1732,7 +1733,8 @@ Public Class Form1
 
                 Loop
             End If
-            PictureBox1.Enabled = True
+            ' The board stays disabled once the record has ended.
+            PictureBox1.Enabled = Not end_status
             end_status = False
         End If
 
@@ -2176,15 +2178,16 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Reloads from the file first, so the new entry is placed into the saved data. Target rules:
-    ''' both combos Auto, or a taken slot, gives the first empty slot. A chosen column with slot
-    ''' Auto gives the first empty slot in that column. Otherwise the chosen column and slot are
-    ''' used.
+    ''' Saves and reloads first, so the new entry is placed into the saved data and the reload keeps
+    ''' the auto reverse and speed settings. Target rules: column Auto, or a taken slot, gives the
+    ''' first empty slot. A chosen column with slot Auto gives the first empty slot in that column.
+    ''' Otherwise the chosen column and slot are used.
     ''' </summary>
     Sub send_data()
         Dim i As Integer
         Dim ii As Integer
 
+        output_data()
         input_data()
         If input_mode = 1 Then
             pic_start()
@@ -2203,10 +2206,9 @@ Public Class Form1
                 GoTo m10
             End If
         Else
-            ' VB evaluates And before Or, so this reads (both combos Auto) Or (the chosen slot
-            ' already holds a record). Either case falls through to the first empty slot in the
-            ' whole store.
-            If Comb_1.SelectedIndex = 0 And Comb_2.SelectedIndex = 0 Or Not kifu_data(Comb_1.SelectedIndex, Comb_2.SelectedIndex) = "" Then
+            ' Column Auto, or a chosen slot that already holds a record, falls through to the first
+            ' empty slot in the whole store.
+            If Comb_1.SelectedIndex = 0 Or Not kifu_data(Comb_1.SelectedIndex, Comb_2.SelectedIndex) = "" Then
                 move_c = Val(lbl_nm.Text)
                 Dim c As Integer = 0
                 Dim c_max As Integer = move_c
@@ -2418,7 +2420,8 @@ m10:
     ''' <summary>
     ''' e.Location is relative to the button, so the button's own position is added to get the form
     ''' point for GetChildAtPoint. Example: a release at (10, 5) in a button at (500, 50) gives
-    ''' (510, 55). The control under that point must be an entry button for its name to parse.
+    ''' (510, 55). A release over anything but an entry button, whose name is a letter and a number,
+    ''' is ignored.
     ''' </summary>
     Private Sub Buttons_MouseUp(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
         If e.Button = Windows.Forms.MouseButtons.Right And show_disp = False Then
@@ -2438,7 +2441,7 @@ m10:
             y = e.Location.Y + btn.Location.Y
             pt = New System.Drawing.Point(x, y)
             ctl3 = Me.GetChildAtPoint(pt)
-            If ctl3 Is Nothing Then
+            If ctl3 Is Nothing OrElse Not IsNumeric(Mid(ctl3.Name, 2)) Then
             Else
                 testdata = ctl3.Name
                 replacedata2 = Mid(testdata, 1, 2)
@@ -2518,9 +2521,10 @@ m10:
     End Sub
 
     ''' <summary>
-    ''' The file is reloaded on every label press.
+    ''' The file is saved and reloaded on every label press.
     ''' </summary>
     Private Sub Label_MouseDown(sender As System.Object, e As System.Windows.Forms.MouseEventArgs)
+        output_data()
         input_data()
         Dim ii As Integer
         Dim testdata As String  '-------------------------------------
@@ -2569,8 +2573,9 @@ m10:
             x = e.Location.X + label1.Location.X
             y = e.Location.Y + label1.Location.Y
             pt = New System.Drawing.Point(x, y)
+            ' Only a release over one of the column labels swaps or renames.
             ctl3 = Me.GetChildAtPoint(pt)
-            If ctl3 Is Nothing Then
+            If ctl3 Is Nothing OrElse Array.IndexOf(lblc, ctl3) < 0 Then
             Else
                 testdata = ctl3.Name
 
@@ -2613,6 +2618,7 @@ m10:
     Private Sub search_exe_Click(sender As System.Object, e As System.EventArgs) Handles search_exe.Click
         Dim i As Integer
         Dim i2 As Integer
+        output_data()
         input_data()
         For i = 1 To 8
             For i2 = 1 To 24

@@ -35,6 +35,11 @@ Public Class Form1Tests
             Assert.Equal(1000, form.TrackBar1.Value)
             Assert.True(File.GetLastWriteTime(DataFile) > New Date(2000, 1, 1))
         End Using
+        File.Delete(DataFile)
+        Using form = Open()
+            Assert.Equal("", form.testButtons1(1).Text)
+            Assert.True(File.Exists(DataFile))
+        End Using
     End Sub
 
     <Fact>
@@ -79,6 +84,14 @@ Public Class Form1Tests
             form.txt_memo.Text = "Second"
             Assert.Equal({"c5に送りました"}, Boxes(Sub() form.send_exe.PerformClick()))
             Assert.StartsWith("53,c5,Second,2,f5d6,f5d6,", File.ReadAllLines(DataFile)(27 + 53))
+            form.Comb_1.SelectedIndex = 0
+            form.Comb_2.SelectedIndex = 5
+            Assert.Equal({"a2に送りました"}, Boxes(Sub() form.send_exe.PerformClick()))
+            ' Auto reverse turned off and not yet saved stays off through the send.
+            form.ck_auto_reverse.Checked = False
+            form.txt_kifu2.Text = "f5f6"
+            Assert.Equal({"a3に送りました"}, Boxes(Sub() form.send_exe.PerformClick()))
+            Assert.False(form.ck_auto_reverse.Checked)
         End Using
     End Sub
 
@@ -132,6 +145,7 @@ Public Class Form1Tests
             Assert.Empty(Boxes(Sub() ClickSquare(form, 2, 2)))
             Assert.Equal("4", form.lbl_nm.Text)
             Assert.Contains("終了です", Boxes(Sub() ClickSquare(form, 2, 3)))
+            Assert.False(form.PictureBox1.Enabled)
         End Using
     End Sub
 
@@ -141,6 +155,7 @@ Public Class Form1Tests
             Assert.Equal({"!"}, Boxes(Sub() ClickSquare(form, 0, 7)))
             Assert.Equal("4", form.lbl_nm.Text)
             Assert.Equal({"終了です", "1回間違えました"}, Boxes(Sub() ClickSquare(form, 2, 3)))
+            Assert.False(form.PictureBox1.Enabled)
         End Using
     End Sub
 
@@ -159,6 +174,7 @@ Public Class Form1Tests
     Public Sub DragSwapsEntriesAndATypedTitleRenamesTheTarget()
         WriteData(1, "25,b1,Game,1,f5d6,f5d6,0,,E")
         Using form = Open()
+            Drag(form.testButtons2(1), form.PictureBox1)
             Drag(form.testButtons2(1), form.testButtons3(2))
             Assert.Equal({"", "Game"}, {form.testButtons2(1).Text, form.testButtons3(2).Text})
             Assert.Equal("50,c2,Game,1,f5d6,f5d6,0,,E", File.ReadAllLines(DataFile)(27 + 50))
