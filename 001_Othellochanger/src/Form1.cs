@@ -766,7 +766,7 @@ namespace Othello_changer
 			{
 				// Math.Round rounds halves to even. An odd length of 5 gives 2 pairs and drops the
 				// last character, while 7 gives 4 pairs, with a final one-character pair.
-				int pairCount = (int)Math.Round(unchecked((double)length / 2.0));
+				int pairCount = (int)Math.Round(length / 2.0);
 				for (this.i = 1; this.i <= pairCount; this.i++)
 				{
 					// chr holds 64 entries (index 0 is unused), so input longer than 129
@@ -846,7 +846,7 @@ namespace Othello_changer
 				int length = Strings.Len(this.input_text);
 				checked
 				{
-					int pairCount = (int)Math.Round(unchecked((double)length / 2.0));
+					int pairCount = (int)Math.Round(length / 2.0);
 					for (this.i = 1; this.i <= pairCount; this.i++)
 					{
 						this.chr[this.i] = Strings.Mid(this.input_text, 1 + 2 * (this.i - 1), 2);
@@ -942,7 +942,7 @@ namespace Othello_changer
                 // why one() and two() can be chained in any order.
                 this.input_text = this.results_t;
                 int length = Strings.Len(this.input_text);
-                int pairCount = (int)Math.Round(unchecked((double)length / 2.0));
+                int pairCount = (int)Math.Round(length / 2.0);
                 for (this.i = 1; this.i <= pairCount; this.i++)
                 {
                     this.j = 1 + 2 * (this.i - 1);
@@ -1101,7 +1101,7 @@ namespace Othello_changer
                 // previous step, or on chr as loaded by the caller when results_t is empty.
                 this.input_text = this.results_t;
                 int length = Strings.Len(this.input_text);
-                int pairCount = (int)Math.Round(unchecked((double)length / 2.0));
+                int pairCount = (int)Math.Round(length / 2.0);
                 for (this.i = 1; this.i <= pairCount; this.i++)
                 {
                     this.j = 1 + 2 * (this.i - 1);
@@ -1182,7 +1182,7 @@ namespace Othello_changer
         private void Start_3(string s)
 		{
 			this.Line_data = s;
-			this.Max = checked((int)Math.Round(unchecked((double)Strings.Len(this.Line_data) / 2.0)));
+			this.Max = (int)Math.Round(Strings.Len(this.Line_data) / 2.0);
 			checked
 			{
 				for (int j = 1; j <= this.Max; j++)
@@ -1255,12 +1255,12 @@ namespace Othello_changer
 		
 		public void YPoint_Get(string Str)
 		{
-			string expression = Strings.Mid(Str, 2, 1);
+			string digit = Strings.Mid(Str, 2, 1);
 			checked
 			{
 				// Val reads only the second character. A rank outside 1 to 8 leaves Y_Now_P at the
 				// previous value.
-				int row = (int)Math.Round(Conversion.Val(expression));
+				int row = (int)Math.Round(Conversion.Val(digit));
 				for (int j = 1; j <= 8; j++)
 				{
 					if (row == j)
@@ -1623,7 +1623,7 @@ namespace Othello_changer
         {
             this.input_text = this.results_t;
             int length = Strings.Len(this.input_text);
-            int pairCount = (int)Math.Round(unchecked((double)length / 2.0));
+            int pairCount = (int)Math.Round(length / 2.0);
             checked
             {
                 for (this.i = 1; this.i <= pairCount; this.i++)
@@ -1781,9 +1781,8 @@ namespace Othello_changer
 		
         private void Form1_Load(object sender, EventArgs e)
 		{
-			string title = "NBoard <--> WZebra";
 			// The designer text is replaced at load, so the button label is set here.
-			this.Button3.Text = title;
+			this.Button3.Text = "NBoard <--> WZebra";
 			this.XStr[1] = "a";
 			this.XStr[2] = "b";
 			this.XStr[3] = "c";
@@ -1814,8 +1813,7 @@ namespace Othello_changer
 		
 		private void ヘルプHToolStripMenuItem_Click(object sender, EventArgs e)
 		{
-			string prompt = "The Reversi diagrams, those begin the squares without f5, will be corrected the diagrams those begin from f5. Furthermore, large characters will be smalls, and spaces will be deleted." + "\r" + "'PA' as the pass will be deleted." + "\r" + "The other moves will be chainged in all cases." + "\r" + "Furthermore, another move by white line  symmetry will be chainged." + "\r" + "And, WZebra moving format will be changed to the NBoard format.";
-			Interaction.MsgBox(prompt, MsgBoxStyle.OkOnly, null);
+			Interaction.MsgBox("The Reversi diagrams, those begin the squares without f5, will be corrected the diagrams those begin from f5. Furthermore, large characters will be smalls, and spaces will be deleted." + "\r" + "'PA' as the pass will be deleted." + "\r" + "The other moves will be chainged in all cases." + "\r" + "Furthermore, another move by white line  symmetry will be chainged." + "\r" + "And, WZebra moving format will be changed to the NBoard format.", MsgBoxStyle.OkOnly, null);
 		}
 		
 		private void コードToolStripMenuItem_Click(object sender, EventArgs e)
@@ -1886,8 +1884,7 @@ namespace Othello_changer
 					// Only A to H were lowered, so a "PA" pass marker has become "Pa" by this
 					// point. This Replace removes exactly those markers. A lowercase "pa" would
 					// not be removed.
-					string output = this.results_t.Replace("Pa", "");
-					this.txtOutput.Text = output;
+					this.txtOutput.Text = this.results_t.Replace("Pa", "");
 				}
 			}
 			else
@@ -1909,7 +1906,7 @@ namespace Othello_changer
 				Array.Clear(this.chr, 0, this.chr.Length);
 				checked
 				{
-					int pairCount = (int)Math.Round(unchecked((double)length / 2.0));
+					int pairCount = (int)Math.Round(length / 2.0);
 					for (this.i = 1; this.i <= pairCount; this.i++)
 					{
 						this.j = 1 + 2 * (this.i - 1);
