@@ -44,7 +44,6 @@ Public Class Cell
     Public Sub Draw2(ByVal g As Graphics)
 
         Dim rect As Rectangle = Rectangle
-        rect = Rectangle
         rect.Inflate(-2, -2)
 
         Select Case Status

@@ -329,13 +329,11 @@ Public Class Form1
         Dim i As Integer
         Dim i2 As Integer '----colum-----
         Dim i3 As Integer
-        Dim ii As Integer '----row----
         Dim i5 As Integer
         Dim move_y As Integer '------default_row ---------------
         Dim add_y As Integer  '-----default_row_colum --------
         Dim row_colum_name As String '------
         Dim start_label As Integer
-        Dim label_name As String
         Dim sShift As Integer = 85
         ' Data is loaded first because the labels and buttons built below take their text from
         ' lbl_name and memo.
@@ -355,7 +353,6 @@ Public Class Form1
             ck_auto_reverse.Checked = False
         End If
 
-        label_name = ""
         start_label = 500
         ' Index 0 stays empty. Labels 1 to 8, 9 to 16 and 17 to 24 are groups 1, 2 and 3 of the
         ' eight columns.
@@ -902,7 +899,6 @@ Public Class Form1
         bord_output_mode = True
         bord_input_mode = False
         cross = True
-        Dim crkstring As String
         Dim testdata As String  '-------------------------------------
         Dim replacedata2 As String
         testdata = CType(sender, Button).Name
@@ -915,9 +911,8 @@ Public Class Form1
                 Exit For
             End If
         Next
-        crkstring = replacedata2
         ' The rest of the name after the letter is the slot. Example: "c12" gives 12.
-        AA = testdata.Substring(crkstring.Length, testdata.Length - crkstring.Length)
+        AA = testdata.Substring(replacedata2.Length, testdata.Length - replacedata2.Length)
 
         selected_x = ii2
         selected_y = AA
@@ -1094,37 +1089,30 @@ Public Class Form1
     ''' </summary>
     Sub input_data()
         Dim reversi_file As String
-        Dim ss() As String
         Dim i As Integer
-        Dim Var_swhitch As Boolean
-        Var_swhitch = False
-
-        Dim Unicode As Encoding = Encoding.GetEncoding("Shift-JIS")
 
         reversi_file = Application.StartupPath & "\" & "reversi_data.csv"
         If Not System.IO.File.Exists(reversi_file) Then output_data()
 
         '-----------------------
         Dim sr As New System.IO.StreamReader(reversi_file, System.Text.Encoding.GetEncoding("Shift-JIS"))
-        Dim json_s As String
+        Dim line_s As String
         Dim data_s() As String
         Dim iii As Integer
-        Dim vv As String
-        Dim iiii As String
 
         sr.ReadLine()
         sr.ReadLine()
         For i = 1 To 8
             For iii = 1 To 3
-                json_s = sr.ReadLine()
-                data_s = json_s.Split(CChar(","))
+                line_s = sr.ReadLine()
+                data_s = line_s.Split(CChar(","))
                 ' Field 1 holds the label name. output_data writes a trailing comma after it, so
                 ' the split yields at least two fields.
                 lbl_name(i, iii) = data_s(1)
             Next
         Next
-        json_s = sr.ReadLine()
-        data_s = json_s.Split(CChar(","))
+        line_s = sr.ReadLine()
+        data_s = line_s.Split(CChar(","))
         ' Field 1 is 1 when auto reverse was on, and field 3 is the TrackBar value.
         upside2 = Val(data_s(1))
         If upside2 = 1 Then
@@ -1142,14 +1130,13 @@ Public Class Form1
         TrackBar1.Maximum = 1000
         TrackBar1.Value = Val(data_s(3))
         sr.ReadLine()
-        Dim data_s2(folda_data_no) As String
         Dim in1 As Integer
         in1 = 0
         For i = 1 To 8
             For iii = 1 To 24
                 in1 = in1 + 1
-                json_s = sr.ReadLine()
-                data_s = json_s.Split(CChar(","))
+                line_s = sr.ReadLine()
+                data_s = line_s.Split(CChar(","))
                 ' Every row output_data writes has nine fields, the last one "E". A row with more
                 ' fields means the comment held commas, and the else branch joins those pieces
                 ' back together.
@@ -1163,13 +1150,11 @@ Public Class Form1
                     If data_s.Length > 2 Then
                         If data_s(2) <> "" Then
                             memo(i, iii) = data_s(2)
-                            vv = data_s(2)
                         End If
                         If data_s(4) <> "" Then kifu_data(i, iii) = data_s(4)
-                        iiii = "---------------------------O*------*O---------------------------"
                         ' Every loaded entry starts from the four-stone starting position in
                         ' board-string form, with initial colour 1 and move count 0.
-                        halfway_pic_data(i, iii) = iiii
+                        halfway_pic_data(i, iii) = "---------------------------O*------*O---------------------------"
                         initial_c(i, iii) = 1
                         player_c(i, iii) = Val(data_s(3))
                         kifu_data_n(i, iii) = n_count(halfway_pic_data(i, iii))
@@ -1187,11 +1172,9 @@ Public Class Form1
                     If data_s.Length > 2 Then
                         If data_s(2) <> "" Then
                             memo(i, iii) = data_s(2)
-                            vv = data_s(2)
                         End If
                         If data_s(4) <> "" Then kifu_data(i, iii) = data_s(4)
-                        iiii = "---------------------------O*------*O---------------------------"
-                        halfway_pic_data(i, iii) = iiii
+                        halfway_pic_data(i, iii) = "---------------------------O*------*O---------------------------"
                         initial_c(i, iii) = 1
                         player_c(i, iii) = Val(data_s(3))
                         kifu_data_n(i, iii) = n_count(halfway_pic_data(i, iii))
@@ -1216,7 +1199,6 @@ Public Class Form1
             Next
         Next
 
-        Var_swhitch = False
         sr.Close()
     End Sub
     ''' <summary>
@@ -1243,14 +1225,14 @@ Public Class Form1
         Dim i, i2 As Integer
         Dim tw As String
         Dim index As Integer
-        Dim uncd As Encoding = Encoding.GetEncoding("Shift-JIS")
+        Dim sjis As Encoding = Encoding.GetEncoding("Shift-JIS")
 
         all_filed = Application.StartupPath & "\" & "reversi_data.csv"
 
         ' Fills al_c up to 24, which the label rows below use.
         button_name()
 
-        Dim sw As New System.IO.StreamWriter(all_filed, False, uncd)   ' 書き込み先ファイル
+        Dim sw As New System.IO.StreamWriter(all_filed, False, sjis)   ' 書き込み先ファイル
 
         '--------------------------------
         sw.Write("Name")
@@ -1510,7 +1492,6 @@ Public Class Form1
     ''' forced pass.
     ''' </summary>
     Sub ChangeTurn()
-        Dim Cell As Cell
         PictureBox1.Invalidate()
 
 
@@ -2210,8 +2191,6 @@ Public Class Form1
             ' empty slot in the whole store.
             If Comb_1.SelectedIndex = 0 Or Not kifu_data(Comb_1.SelectedIndex, Comb_2.SelectedIndex) = "" Then
                 move_c = Val(lbl_nm.Text)
-                Dim c As Integer = 0
-                Dim c_max As Integer = move_c
                 ' Scans column 1 slots 1 to 24, then column 2, and so on. If all 192 slots hold
                 ' records, hajime1 and hajime2 keep the combo indexes read above.
                 For i = 1 To folda_data_no
@@ -2264,8 +2243,7 @@ Public Class Form1
         Else
             Dim str As String = txt_memo.Text
             If str.IndexOf(",") >= 0 Then
-                Dim str2 = str.Replace(",", ".")
-                memo(hajime1, hajime2) = str2
+                memo(hajime1, hajime2) = str.Replace(",", ".")
             Else
                 memo(hajime1, hajime2) = str
             End If
@@ -2274,7 +2252,6 @@ Public Class Form1
         MsgBox(al_c(hajime1) & hajime2 & "に送りました")
         input_data()
         Grid.Initialize()
-        Dim fm1 As Form = Form.ActiveForm
         display_c()
         Exit Sub
 m10:
@@ -2396,7 +2373,6 @@ m10:
         Dim AA As Integer
         Dim ii2 As Integer
         Dim ii As Integer
-        Dim crkstring As String
         Dim testdata As String  '-------------------------------------
         Dim replacedata2 As String
         If e.Button = Windows.Forms.MouseButtons.Right And show_disp = False Then
@@ -2410,8 +2386,7 @@ m10:
                     Exit For
                 End If
             Next
-            crkstring = replacedata2
-            AA = testdata.Substring(crkstring.Length, testdata.Length - crkstring.Length)
+            AA = testdata.Substring(replacedata2.Length, testdata.Length - replacedata2.Length)
             selected_x = ii2
             selected_y = AA
         End If
@@ -2433,7 +2408,6 @@ m10:
             Dim ii As Integer
             Dim AA As Integer
             Dim ii2 As Integer
-            Dim crkstring As String
             Dim testdata As String  '-------------------------------------
             Dim replacedata2 As String
             btn = CType(sender, Button)
@@ -2452,8 +2426,7 @@ m10:
                         Exit For
                     End If
                 Next
-                crkstring = replacedata2
-                AA = testdata.Substring(crkstring.Length, testdata.Length - crkstring.Length)
+                AA = testdata.Substring(replacedata2.Length, testdata.Length - replacedata2.Length)
                 selected_x2 = ii2
                 selected_y2 = AA
                 ' Releasing on the same button skips the swap, though a typed title still renames
@@ -2531,7 +2504,6 @@ m10:
         Dim replacedata2 As String
         Dim AA As Integer
         Dim ii2 As Integer
-        Dim crkstring As String
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 testdata = CType(sender, Label).Name
@@ -2546,7 +2518,6 @@ m10:
                     End If
                 Next
                 AA = Val(Mid(testdata, 6, 1))
-                crkstring = replacedata2
                 selected_x = ii2
                 selected_y = AA
             End If
@@ -2566,7 +2537,6 @@ m10:
             Dim ii2 As Integer
             Dim replacedata2 As String
             Dim testdata As String  '-------------------------------------
-            Dim crkstring As String
             testdata = ""
             replacedata2 = ""
             label1 = CType(sender, Label)
@@ -2587,7 +2557,6 @@ m10:
                     End If
                 Next
                 AA = Val(Mid(testdata, 6, 1))
-                crkstring = replacedata2
                 selected_x2 = ii2
                 selected_y2 = AA
                 label_v2 = lbl_name(selected_x2, selected_y2)
